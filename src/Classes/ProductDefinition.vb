@@ -198,23 +198,23 @@ Namespace Classes
 
             prerequisiteElement.Add(New XAttribute("FriendlyName", "C++ Runtime Files"))
             prerequisiteElement.Add(New XAttribute("UpdateFileName", "VC_redist.x86"))
-            prerequisiteElement.Add(New XAttribute("Type", PreRequisiteChoice.Setup.ToString))
+            prerequisiteElement.Add(New XAttribute("Type", PreRequisiteChoice.Installer.ToString))
             prerequisiteElement.Add(New XAttribute("ExistenceCheck", PreRequisiteExistenceCheckType.RegistryKey.ToString))
 
             registryKeyElement.Add(New XAttribute("RegistryKey", "HKEY_LOCAL_MACHINE\SOFTWARE\WOW6432Node\Microsoft\VisualStudio\14.0\VC\Runtimes\X64"))
             registryKeyElement.Add(New XAttribute("RegistrySubKey", "Installed"))
-            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.DWORD.ToString))
+            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.Numeric.ToString))
             registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareValue", "1"))
-            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareOperator", PreRequisiteRegistrySubkeyCompareOperator.EqualTo.ToString))
+            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareOperator", PreRequisiteRegistrySubkeyCompareOperator.Equal.ToString))
 
             registryKeysElement.Add(registryKeyElement)
 
             registryKeyElement = New XElement("Key")
             registryKeyElement.Add(New XAttribute("RegistryKey", "HKEY_LOCAL_MACHINE\SOFTWARE\WOW6432Node\Microsoft\VisualStudio\14.0\VC\Runtimes\X86"))
             registryKeyElement.Add(New XAttribute("RegistrySubKey", "Installed"))
-            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.DWORD.ToString))
+            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.Numeric.ToString))
             registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareValue", "1"))
-            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareOperator", PreRequisiteRegistrySubkeyCompareOperator.EqualTo.ToString))
+            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareOperator", PreRequisiteRegistrySubkeyCompareOperator.Equal.ToString))
 
             registryKeysElement.Add(registryKeyElement)
 
@@ -226,8 +226,8 @@ Namespace Classes
             prerequisiteElement = New XElement("Prerequisite")
             prerequisiteElement.Add(New XAttribute("FriendlyName", "Barcode Font"))
             prerequisiteElement.Add(New XAttribute("UpdateFileName", "3OF9.TTF"))
-            prerequisiteElement.Add(New XAttribute("Type", PreRequisiteChoice.CopyFile.ToString))
-            prerequisiteElement.Add(New XAttribute("ExistenceCheck", PreRequisiteExistenceCheckType.FontName.ToString))
+            prerequisiteElement.Add(New XAttribute("Type", PreRequisiteChoice.Font.ToString))
+            prerequisiteElement.Add(New XAttribute("ExistenceCheck", PreRequisiteExistenceCheckType.Font.ToString))
             prerequisiteElement.Add(New XAttribute("FontName", "3 of 9 Barcode"))
 
             prerequisitesElement.Add(prerequisiteElement)
@@ -235,7 +235,7 @@ Namespace Classes
             prerequisiteElement = New XElement("Prerequisite")
             prerequisiteElement.Add(New XAttribute("FriendlyName", "DOT NET Framework 4.7.2"))
             prerequisiteElement.Add(New XAttribute("UpdateFileName", "dotnetframework472.exe"))
-            prerequisiteElement.Add(New XAttribute("Type", PreRequisiteChoice.Setup.ToString))
+            prerequisiteElement.Add(New XAttribute("Type", PreRequisiteChoice.Installer.ToString))
             prerequisiteElement.Add(New XAttribute("ExistenceCheck", PreRequisiteExistenceCheckType.RegistryKey.ToString))
 
             registryKeysElement = New XElement("RegistryKeys")
@@ -243,11 +243,11 @@ Namespace Classes
 
             registryKeyElement.Add(New XAttribute("RegistryKey", "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full\"))
             registryKeyElement.Add(New XAttribute("RegistrySubKey", "Version"))
-            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.DWORD.ToString))
+            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.Numeric.ToString))
             registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareValue", "461808"))
-            ' GreaterThanEqualTo means any installed value at or above the compare value passes
+            ' GreaterThanOrEqualTo means any installed value at or above the compare value passes
             ' the check.
-            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareOperator", PreRequisiteRegistrySubkeyCompareOperator.GreaterThanEqualTo.ToString))
+            registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareOperator", PreRequisiteRegistrySubkeyCompareOperator.GreaterThanOrEqualTo.ToString))
 
             registryKeysElement.Add(registryKeyElement)
             prerequisiteElement.Add(registryKeysElement)

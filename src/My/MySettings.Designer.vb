@@ -123,4 +123,17 @@ Partial Friend NotInheritable Class MySettings
         End Set
     End Property
 End Class
+
+<Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+ Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+ Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+Friend Module MySettingsProperty
+    
+    <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+    Friend ReadOnly Property Settings() As Global.DocumentProPackagingUtility.My.MySettings
+        Get
+            Return Global.DocumentProPackagingUtility.My.MySettings.Default
+        End Get
+    End Property
+End Module
 End Namespace
