@@ -83,11 +83,11 @@ Public Class MainForm
           StatusLabel.Text &= "  Encountered error."
           MessageBox.Show("The path to the DAL assembly is not valid.", "Invalid Path", MessageBoxButtons.OK, MessageBoxIcon.Error)
           Return
-        ElseIf Not File.Exists(Path.Combine(TextBoxCommonPath.Text, "DocuPro.Common.Dll")) Then
+        ElseIf Not File.Exists(Path.Combine(TextBoxCommonPath.Text, "DocuPro.Common.dll")) Then
           StatusLabel.Text &= "  Encountered error."
           MessageBox.Show("The Common assembly is not located in the selected Common path.", "Missing File", MessageBoxButtons.OK, MessageBoxIcon.Error)
           Return
-        ElseIf Not File.Exists(Path.Combine(TextBoxDalPath.Text, "DocuPro.DataAccess.Dll")) Then
+        ElseIf Not File.Exists(Path.Combine(TextBoxDalPath.Text, "DocuPro.DataAccess.dll")) Then
           StatusLabel.Text &= "  Encountered error."
           MessageBox.Show("The DAL assembly is not located in the selected DAL path.", "Missing File", MessageBoxButtons.OK, MessageBoxIcon.Error)
           Return
@@ -95,12 +95,9 @@ Public Class MainForm
           Dim dalPath As String = Path.Combine(TextBoxDalPath.Text, "DocuPro.DataAccess.dll")
           Dim commonPath As String = Path.Combine(TextBoxCommonPath.Text, "DocuPro.Common.dll")
           Dim passwordGeneratorPath As String = Path.Combine(TextBoxDalPath.Text, "PasswordGenerator.dll")
-          ' The assemblies are copied under the current directory, but the copy into the package
-          ' reads ResourceAssemblies under Application.StartupPath. The new assemblies are
-          ' packaged only when both are the same folder.
-          Dim copyDalPath As String = Path.Combine(Directory.GetCurrentDirectory(), "ResourceAssemblies", "DocuPro.DataAccess.dll")
-          Dim copyCommonPath As String = Path.Combine(Directory.GetCurrentDirectory(), "ResourceAssemblies", "DocuPro.Common.dll")
-          Dim copyPasswordGeneratorPath As String = Path.Combine(Directory.GetCurrentDirectory(), "ResourceAssemblies", "PasswordGenerator.dll")
+          Dim copyDalPath As String = Path.Combine(Application.StartupPath, "ResourceAssemblies", "DocuPro.DataAccess.dll")
+          Dim copyCommonPath As String = Path.Combine(Application.StartupPath, "ResourceAssemblies", "DocuPro.Common.dll")
+          Dim copyPasswordGeneratorPath As String = Path.Combine(Application.StartupPath, "ResourceAssemblies", "PasswordGenerator.dll")
 
           File.Copy(dalPath, copyDalPath, True)
           File.Copy(commonPath, copyCommonPath, True)
@@ -148,7 +145,7 @@ Public Class MainForm
           My.Computer.FileSystem.DeleteDirectory(tempPath, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
           StatusLabel.Text = "Opening destination folder..."
           StatusLabel.Update()
-          Process.Start(DestinationPathTextBox.Text)
+          Process.Start("explorer.exe", DestinationPathTextBox.Text)
           StatusLabel.Text = "Packaging complete."
           StatusLabel.Update()
           ' The last build name is recorded and saved only after a run reaches the end.

@@ -36,7 +36,7 @@ Module SignToolRunner
 
         ' Run the signtool process
         Dim psi As New ProcessStartInfo() With {
-            .FileName = $"""{signToolPath}""", ' Path to signtool.exe (quoted in case of spaces)
+            .FileName = signToolPath, ' Path to signtool.exe (Process quotes it itself)
             .Arguments = arguments,
             .UseShellExecute = False,
             .RedirectStandardOutput = True, ' Capture output for debugging
