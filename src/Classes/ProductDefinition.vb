@@ -62,14 +62,14 @@ Namespace Classes
                 Dim fileElements = From files In document.Descendants("Prerequisites").Descendants("Prerequisite")
                                    Select New PreRequisiteElement With {.FriendlyName = CStr(files.Attribute("FriendlyName")),
                                                                         .UpdateFileName = CStr(files.Attribute("UpdateFileName")),
-                                                                        .Type = CInt(CStr(files.Attribute("Type"))),
-                                                                        .ExistenceCheck = CInt(CStr(files.Attribute("ExistenceCheck"))),
+                                                                        .Type = [Enum].Parse(GetType(PreRequisiteChoice), CStr(files.Attribute("Type"))),
+                                                                        .ExistenceCheck = [Enum].Parse(GetType(PreRequisiteExistenceCheckType), CStr(files.Attribute("ExistenceCheck"))),
                                                                         .FilePath = CStr(files.Attribute("FilePath")),
                                                                         .RegistryKeys = (From subkeyvalue In files.Descendants("Key")
                                                                                          Select New RegistryKeyElement With {.RegistryKey = CStr(subkeyvalue.Attribute("RegistryKey")),
                                                                                                                              .RegistrySubkey = CStr(subkeyvalue.Attribute("RegistrySubKey")),
-                                                                                                                             .RegistrySubkeyCompareDataType = CInt(CStr(subkeyvalue.Attribute("RegistrySubkeyCompareDataType"))),
-                                                                                                                             .RegistrySubkeyCompareOperator = CInt(CStr(subkeyvalue.Attribute("RegistrySubkeyCompareOperator"))),
+                                                                                                                             .RegistrySubkeyCompareDataType = [Enum].Parse(GetType(PreRequisiteRegistrySubkeyCompareDataType), CStr(subkeyvalue.Attribute("RegistrySubkeyCompareDataType"))),
+                                                                                                                             .RegistrySubkeyCompareOperator = [Enum].Parse(GetType(PreRequisiteRegistrySubkeyCompareOperator), CStr(subkeyvalue.Attribute("RegistrySubkeyCompareOperator"))),
                                                                                                                              .RegistrySubkeyCompareValue = CStr(subkeyvalue.Attribute("RegistrySubkeyCompareValue"))}).ToList()}
 
                 Return fileElements.ToList
