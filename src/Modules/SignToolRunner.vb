@@ -47,10 +47,11 @@ Module SignToolRunner
         ' Start the process
         Try
             Using proc As Process = Process.Start(psi)
-                ' Output is read to the end before WaitForExit, since waiting first can stall once
-                ' the redirected pipe buffer fills.
+                ' Both streams are read to the end before WaitForExit, stderr alongside stdout, since
+                ' waiting first, or on one stream alone, can stall once a redirected pipe buffer fills.
+                Dim errorRead = proc.StandardError.ReadToEndAsync()
                 Dim output As String = proc.StandardOutput.ReadToEnd()
-                Dim errorOutput As String = proc.StandardError.ReadToEnd()
+                Dim errorOutput As String = errorRead.Result
                 proc.WaitForExit()
 
                 ' Log output for debugging (optional)
@@ -71,6 +72,7 @@ Module SignToolRunner
             End Using
         Catch ex As Exception
             Console.WriteLine("Exception: " & ex.Message)
+            Throw
         End Try
     End Sub
 End Module

@@ -18,7 +18,7 @@ Public Class SignToolRunnerTests
     End Sub
 
     <Fact>
-    Public Sub SigningFailureLeavesTheFileUnsignedWithoutThrowing()
+    Public Sub SigningFailureThrowsAndLeavesTheFileUnsigned()
         Dim executable = Path.Combine(NewTempFolder(), "DocuPro.exe")
         File.Copy(GetType(DocumentProPackagingUtility.MainForm).Assembly.Location, executable)
         Dim original = File.ReadAllBytes(executable)
@@ -26,7 +26,8 @@ Public Class SignToolRunnerTests
         Directory.CreateDirectory(Path.Combine(clientWithoutMetadata, "bin", "x64"))
         File.Copy(Path.Combine(SigningClient, "bin", "x64", "Azure.CodeSigning.Dlib.dll"), Path.Combine(clientWithoutMetadata, "bin", "x64", "Azure.CodeSigning.Dlib.dll"))
 
-        SignToolRunner.SignExecutable(executable, clientWithoutMetadata, SignTool)
+        Dim failure = Assert.Throws(Of Exception)(Sub() SignToolRunner.SignExecutable(executable, clientWithoutMetadata, SignTool))
+        Assert.Equal("SignTool failed with exit code 1", failure.Message)
 
         Assert.Equal(original, File.ReadAllBytes(executable))
     End Sub
