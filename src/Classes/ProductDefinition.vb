@@ -242,7 +242,7 @@ Namespace Classes
             registryKeyElement = New XElement("Key")
 
             registryKeyElement.Add(New XAttribute("RegistryKey", "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full\"))
-            registryKeyElement.Add(New XAttribute("RegistrySubKey", "Version"))
+            registryKeyElement.Add(New XAttribute("RegistrySubKey", "Release"))
             registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareDataType", PreRequisiteRegistrySubkeyCompareDataType.Numeric.ToString))
             registryKeyElement.Add(New XAttribute("RegistrySubkeyCompareValue", "461808"))
             ' GreaterThanOrEqualTo means any installed value at or above the compare value passes
@@ -393,7 +393,7 @@ Namespace Classes
             Dim myFileVersionInfo As System.Diagnostics.FileVersionInfo
             myFileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(fileInfo.FullName)
 
-            Return myFileVersionInfo.FileVersion.Replace(", ", ".")
+            Return myFileVersionInfo.FileVersion?.Replace(", ", ".")
 
         End Function
 
@@ -464,10 +464,9 @@ Namespace Classes
 
         Private Shared Function GetFileName(appPath As String, fileInfo As FileInfo) As String
 
-            ' Precondition: fileInfo is under appPath and appPath has no trailing separator. For
-            ' example, "C:\App" and "C:\App\Bin\x.dll" give "Bin\x.dll". A trailing backslash
-            ' would cut the first character of the name.
-            Return fileInfo.FullName.Substring(appPath.Length + 1)
+            ' Precondition: fileInfo is under appPath. For example, "C:\App" and "C:\App\Bin\x.dll"
+            ' give "Bin\x.dll"; a trailing separator on appPath is left out of the count.
+            Return fileInfo.FullName.Substring(appPath.TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar).Length + 1)
 
         End Function
 

@@ -14,8 +14,9 @@ Public Class ProductDefinitionTests
 
     <Fact>
     Public Sub CreateWritesPrerequisitesAndOneFileEntryPerFile()
+        Dim app = NewAppFolder()
         Dim output = NewTempFolder()
-        ProductDefinition.Create(NewAppFolder(), output)
+        ProductDefinition.Create(app, output)
 
         Dim root = XDocument.Load(Path.Combine(output, "ProductDefinition.xml")).Root
         Dim prerequisites = root.Element("Prerequisites").Elements("Prerequisite").ToList()
@@ -34,6 +35,11 @@ Public Class ProductDefinitionTests
         Assert.Equal("9", CStr(files("Font.ttf").Attribute("Location")))
         Assert.Equal("1", CStr(files("Readme.txt").Attribute("Location")))
         Assert.Equal("Report Viewer v2", CStr(files(Path.Combine("Bin", "Report_Viewer.v2.dll")).Attribute("Description")))
+
+        ' A source path typed with a trailing separator gives the same names.
+        Dim withSeparator = NewTempFolder()
+        ProductDefinition.Create(app & Path.DirectorySeparatorChar, withSeparator)
+        Assert.Equal(files.Keys, XDocument.Load(Path.Combine(withSeparator, "ProductDefinition.xml")).Descendants("File").Select(Function(f) CStr(f.Attribute("Name"))))
     End Sub
 
     <Fact>
@@ -101,6 +107,7 @@ Public Class ProductDefinitionTests
                                     Assert.Equal("1", k.RegistrySubkeyCompareValue)
                                 End Sub)
         Dim frameworkKey = prerequisites(2).RegistryKeys.Single()
+        Assert.Equal("Release", frameworkKey.RegistrySubkey)
         Assert.Equal(PreRequisiteRegistrySubkeyCompareOperator.GreaterThanOrEqualTo, frameworkKey.RegistrySubkeyCompareOperator)
         Assert.Equal("461808", frameworkKey.RegistrySubkeyCompareValue)
     End Sub
