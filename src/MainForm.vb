@@ -106,40 +106,45 @@ Public Class MainForm
           File.Copy(passwordGeneratorPath, copyPasswordGeneratorPath, True)
 
           ' Each run stages into its own randomly named folder under the system temp path. It is
-          ' deleted after zipping, but only if every step before that succeeds.
+          ' deleted after zipping, or as soon as a step before that fails.
           Dim tempPath As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
           Directory.CreateDirectory(tempPath)
-          StatusLabel.Text = "Creating product definition..."
-          StatusLabel.Update()
-          ProductDefinition.Create(SourcePathTextBox.Text, tempPath)
-          StatusLabel.Text = "Copying files..."
-          StatusLabel.Update()
-          ' ProductDefinition.Create has already written into tempPath. Because these copies
-          ' overwrite, a same-named file in the source or resource folders replaces what it wrote.
-          My.Computer.FileSystem.CopyDirectory(SourcePathTextBox.Text, tempPath, True)
-          My.Computer.FileSystem.CopyDirectory(Path.Combine(Application.StartupPath, "ResourceExecutables"), tempPath, True)
-          My.Computer.FileSystem.CopyDirectory(Path.Combine(Application.StartupPath, "ResourceAssemblies"), Path.Combine(tempPath, "ResourceAssemblies"), True)
-
-          ' Call the signing method before zipping
-          StatusLabel.Text = "Signing executables..."
-          StatusLabel.Update()
           Try
-            Dim folderToSign As String = tempPath ' Pass tempPath as the folder to sign
-            Dim dirInfo As New DirectoryInfo(folderToSign)
-            ' Only executables named DocuPro*.exe, in any subfolder, are signed. A failure is
-            ' reported, but packaging goes on and the zip is still built.
-            Dim exeFiles As FileInfo() = dirInfo.GetFiles("DocuPro*.exe", SearchOption.AllDirectories)
-            For Each exeFile As FileInfo In exeFiles
-              SignToolRunner.SignExecutable(exeFile.FullName, TextBoxCodeSigningToolBasePath.Text, TextBoxPathToSignTool.Text)
-            Next
-          Catch ex As Exception
-            ' Handle any exceptions
-            MessageBox.Show("An error occurred: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-          End Try
+            StatusLabel.Text = "Creating product definition..."
+            StatusLabel.Update()
+            ProductDefinition.Create(SourcePathTextBox.Text, tempPath)
+            StatusLabel.Text = "Copying files..."
+            StatusLabel.Update()
+            ' ProductDefinition.Create has already written into tempPath. Because these copies
+            ' overwrite, a same-named file in the source or resource folders replaces what it wrote.
+            My.Computer.FileSystem.CopyDirectory(SourcePathTextBox.Text, tempPath, True)
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(Application.StartupPath, "ResourceExecutables"), tempPath, True)
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(Application.StartupPath, "ResourceAssemblies"), Path.Combine(tempPath, "ResourceAssemblies"), True)
 
-          StatusLabel.Text = "Zipping package..."
-          StatusLabel.Update()
-          _ZipExport(tempPath)
+            ' Call the signing method before zipping
+            StatusLabel.Text = "Signing executables..."
+            StatusLabel.Update()
+            Try
+              Dim folderToSign As String = tempPath ' Pass tempPath as the folder to sign
+              Dim dirInfo As New DirectoryInfo(folderToSign)
+              ' Only executables named DocuPro*.exe, in any subfolder, are signed. A failure is
+              ' reported, but packaging goes on and the zip is still built.
+              Dim exeFiles As FileInfo() = dirInfo.GetFiles("DocuPro*.exe", SearchOption.AllDirectories)
+              For Each exeFile As FileInfo In exeFiles
+                SignToolRunner.SignExecutable(exeFile.FullName, TextBoxCodeSigningToolBasePath.Text, TextBoxPathToSignTool.Text)
+              Next
+            Catch ex As Exception
+              ' Handle any exceptions
+              MessageBox.Show("An error occurred: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
+
+            StatusLabel.Text = "Zipping package..."
+            StatusLabel.Update()
+            _ZipExport(tempPath)
+          Catch
+            My.Computer.FileSystem.DeleteDirectory(tempPath, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+            Throw
+          End Try
           StatusLabel.Text = "File cleanup..."
           StatusLabel.Update()
           My.Computer.FileSystem.DeleteDirectory(tempPath, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
@@ -250,12 +255,13 @@ Public Class MainForm
     z.CreateEmptyDirectories = True
     ' The archive is written outside tempDirectory so the recursive zip cannot include itself. It
     ' is moved only after the overwrite question, so answering No leaves the existing package as
-    ' it was.
+    ' it was and deletes the new archive.
     z.CreateZip(Path.Combine(tempZipFullPath, ProductVersionTextBox.Text), tempDirectory, True, "")
 
     If File.Exists(zipPath) Then
       Dim d As DialogResult = MessageBox.Show(String.Format("The file {0} already exists.  Would you like to overwrite it?", zipPath), "Export folder contains files", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
       If d = DialogResult.No Then
+        File.Delete(Path.Combine(tempZipFullPath, ProductVersionTextBox.Text))
         Return
       End If
       ' File.Move fails when the target exists, so the old package must be removed first.
