@@ -34,7 +34,7 @@ Namespace Classes
 
                 ' Uses the same filter and ordering as Create, so both paths list files in the
                 ' same order.
-                Dim fileInfos = di.GetFiles("*.*", SearchOption.AllDirectories).Where(Function(f) Not f.Name.EndsWith("imspkg")).OrderBy(Function(f) GetFileName(currentPath, f)).Select(Function(f) f).ToArray
+                Dim fileInfos = di.GetFiles("*.*", SearchOption.AllDirectories).Where(Function(f) Not f.Name.EndsWith("imspkg")).OrderBy(Function(f) GetFileName(currentPath, f)).ToArray
 
                 Dim updateFileElements = From fileInfo In fileInfos
                                          Select GetFileElement(currentPath, fileInfo)
@@ -111,7 +111,7 @@ Namespace Classes
 
             ' Skips names ending in "imspkg" (a case-sensitive match). Sorting by relative path
             ' keeps the manifest order stable between runs.
-            Dim fileInfos = di.GetFiles("*.*", SearchOption.AllDirectories).Where(Function(f) Not f.Name.EndsWith("imspkg")).OrderBy(Function(f) GetFileName(appPath, f)).Select(Function(f) f).ToArray
+            Dim fileInfos = di.GetFiles("*.*", SearchOption.AllDirectories).Where(Function(f) Not f.Name.EndsWith("imspkg")).OrderBy(Function(f) GetFileName(appPath, f)).ToArray
 
             Dim mainDocument = New XDocument(New XElement("ProductDefinition", New XAttribute("IconVersion", "100")))
 
@@ -219,7 +219,6 @@ Namespace Classes
             registryKeysElement.Add(registryKeyElement)
 
             prerequisiteElement.Add(registryKeysElement)
-            prerequisiteElement.Add()
 
             prerequisitesElement.Add(prerequisiteElement)
 
@@ -456,7 +455,7 @@ Namespace Classes
                 extension.Equals(".config", StringComparison.InvariantCultureIgnoreCase) OrElse
                 extension.Equals(".xlg", StringComparison.InvariantCultureIgnoreCase) OrElse
                 extension.Equals(".dic", StringComparison.InvariantCultureIgnoreCase) OrElse
-                extension.Equals(".aff", StringComparison.InvariantCultureIgnoreCase) Then deployFileName &= Convert.ToString(".deploy")
+                extension.Equals(".aff", StringComparison.InvariantCultureIgnoreCase) Then deployFileName &= ".deploy"
 
             Return deployFileName
 
