@@ -59,20 +59,20 @@ Namespace Classes
 
                 Dim document = XDocument.Load(sourceMaster)
 
-                Dim fileElements = From files In document.Descendants("Prerequisites").Descendants("Prerequisite")
-                                   Select New PreRequisiteElement With {.FriendlyName = CStr(files.Attribute("FriendlyName")),
-                                                                        .UpdateFileName = CStr(files.Attribute("UpdateFileName")),
-                                                                        .Type = [Enum].Parse(GetType(PreRequisiteChoice), CStr(files.Attribute("Type"))),
-                                                                        .ExistenceCheck = [Enum].Parse(GetType(PreRequisiteExistenceCheckType), CStr(files.Attribute("ExistenceCheck"))),
-                                                                        .FilePath = CStr(files.Attribute("FilePath")),
-                                                                        .RegistryKeys = (From subkeyvalue In files.Descendants("Key")
-                                                                                         Select New RegistryKeyElement With {.RegistryKey = CStr(subkeyvalue.Attribute("RegistryKey")),
-                                                                                                                             .RegistrySubkey = CStr(subkeyvalue.Attribute("RegistrySubKey")),
-                                                                                                                             .RegistrySubkeyCompareDataType = [Enum].Parse(GetType(PreRequisiteRegistrySubkeyCompareDataType), CStr(subkeyvalue.Attribute("RegistrySubkeyCompareDataType"))),
-                                                                                                                             .RegistrySubkeyCompareOperator = [Enum].Parse(GetType(PreRequisiteRegistrySubkeyCompareOperator), CStr(subkeyvalue.Attribute("RegistrySubkeyCompareOperator"))),
-                                                                                                                             .RegistrySubkeyCompareValue = CStr(subkeyvalue.Attribute("RegistrySubkeyCompareValue"))}).ToList()}
+                Dim prerequisiteElements = From prerequisite In document.Descendants("Prerequisites").Descendants("Prerequisite")
+                                           Select New PreRequisiteElement With {.FriendlyName = CStr(prerequisite.Attribute("FriendlyName")),
+                                                                                .UpdateFileName = CStr(prerequisite.Attribute("UpdateFileName")),
+                                                                                .Type = [Enum].Parse(GetType(PreRequisiteChoice), CStr(prerequisite.Attribute("Type"))),
+                                                                                .ExistenceCheck = [Enum].Parse(GetType(PreRequisiteExistenceCheckType), CStr(prerequisite.Attribute("ExistenceCheck"))),
+                                                                                .FilePath = CStr(prerequisite.Attribute("FilePath")),
+                                                                                .RegistryKeys = (From subkeyvalue In prerequisite.Descendants("Key")
+                                                                                                 Select New RegistryKeyElement With {.RegistryKey = CStr(subkeyvalue.Attribute("RegistryKey")),
+                                                                                                                                     .RegistrySubkey = CStr(subkeyvalue.Attribute("RegistrySubKey")),
+                                                                                                                                     .RegistrySubkeyCompareDataType = [Enum].Parse(GetType(PreRequisiteRegistrySubkeyCompareDataType), CStr(subkeyvalue.Attribute("RegistrySubkeyCompareDataType"))),
+                                                                                                                                     .RegistrySubkeyCompareOperator = [Enum].Parse(GetType(PreRequisiteRegistrySubkeyCompareOperator), CStr(subkeyvalue.Attribute("RegistrySubkeyCompareOperator"))),
+                                                                                                                                     .RegistrySubkeyCompareValue = CStr(subkeyvalue.Attribute("RegistrySubkeyCompareValue"))}).ToList()}
 
-                Return fileElements.ToList
+                Return prerequisiteElements.ToList
 
             Catch ex As Exception
                 Return Nothing
