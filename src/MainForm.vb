@@ -125,8 +125,7 @@ Public Class MainForm
             StatusLabel.Text = "Signing executables..."
             StatusLabel.Update()
             Try
-              Dim folderToSign As String = tempPath ' Pass tempPath as the folder to sign
-              Dim dirInfo As New DirectoryInfo(folderToSign)
+              Dim dirInfo As New DirectoryInfo(tempPath)
               ' Only executables named DocuPro*.exe, in any subfolder, are signed. A failure is
               ' reported, but packaging goes on and the zip is still built.
               Dim exeFiles As FileInfo() = dirInfo.GetFiles("DocuPro*.exe", SearchOption.AllDirectories)
