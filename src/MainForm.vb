@@ -249,18 +249,18 @@ Public Class MainForm
       ProductVersionTextBox.Text &= ".zip"
     End If
     Dim z = New FastZip()
-    Dim tempZipFullPath As String = Path.GetTempPath()
+    Dim tempZipFolder As String = Path.GetTempPath()
     Dim zipPath As String = Path.Combine(DestinationPathTextBox.Text, ProductVersionTextBox.Text)
     z.CreateEmptyDirectories = True
     ' The archive is written outside tempDirectory so the recursive zip cannot include itself. It
     ' is moved only after the overwrite question, so answering No leaves the existing package as
     ' it was and deletes the new archive.
-    z.CreateZip(Path.Combine(tempZipFullPath, ProductVersionTextBox.Text), tempDirectory, True, "")
+    z.CreateZip(Path.Combine(tempZipFolder, ProductVersionTextBox.Text), tempDirectory, True, "")
 
     If File.Exists(zipPath) Then
       Dim d As DialogResult = MessageBox.Show(String.Format("The file {0} already exists.  Would you like to overwrite it?", zipPath), "Export folder contains files", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
       If d = DialogResult.No Then
-        File.Delete(Path.Combine(tempZipFullPath, ProductVersionTextBox.Text))
+        File.Delete(Path.Combine(tempZipFolder, ProductVersionTextBox.Text))
         Return
       End If
       ' File.Move fails when the target exists, so the old package must be removed first.
@@ -270,7 +270,7 @@ Public Class MainForm
     If Not Directory.Exists(DestinationPathTextBox.Text) Then
       Directory.CreateDirectory(DestinationPathTextBox.Text)
     End If
-    File.Move(Path.Combine(tempZipFullPath, ProductVersionTextBox.Text), zipPath)
+    File.Move(Path.Combine(tempZipFolder, ProductVersionTextBox.Text), zipPath)
   End Sub
 
   Private Sub ButtonSelectSignTool_Click(sender As Object, e As EventArgs) Handles ButtonSelectSignTool.Click
