@@ -140,13 +140,11 @@ Public Class MainForm
             StatusLabel.Text = "Zipping package..."
             StatusLabel.Update()
             _ZipExport(tempPath)
-          Catch
+            StatusLabel.Text = "File cleanup..."
+            StatusLabel.Update()
+          Finally
             My.Computer.FileSystem.DeleteDirectory(tempPath, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
-            Throw
           End Try
-          StatusLabel.Text = "File cleanup..."
-          StatusLabel.Update()
-          My.Computer.FileSystem.DeleteDirectory(tempPath, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
           StatusLabel.Text = "Opening destination folder..."
           StatusLabel.Update()
           Process.Start("explorer.exe", DestinationPathTextBox.Text)
